@@ -65,25 +65,25 @@ Public Class Form1
         store_img.ImageLocation = Nothing
         ' Read-only files would make the recursive delete fail, so their flags are cleared first.
         togli_read()
-        My.Computer.FileSystem.DeleteDirectory("c:\temp_01\", FileIO.DeleteDirectoryOption.DeleteAllContents)
+        My.Computer.FileSystem.DeleteDirectory(My.Settings.cartella_temporanea, FileIO.DeleteDirectoryOption.DeleteAllContents)
     End Sub
 
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' c:\BackUp_MOD holds backups and a copy of Ionic.Zip.dll from resources, written only
         ' when absent; c:\temp_01 is the working area for extracted mods.
-        If My.Computer.FileSystem.DirectoryExists("c:\BackUp_MOD\") = False Then
-            My.Computer.FileSystem.CreateDirectory("c:\BackUp_MOD\")
+        If My.Computer.FileSystem.DirectoryExists(My.Settings.cartella_backup) = False Then
+            My.Computer.FileSystem.CreateDirectory(My.Settings.cartella_backup)
         End If
 
-        If My.Computer.FileSystem.FileExists("c:\BackUp_MOD\Ionic.Zip.dll") = False Then
-            File.WriteAllBytes("c:\BackUp_MOD\Ionic.Zip.dll", My.Resources.Ionic_Zip)
-            File.SetAttributes("c:\BackUp_MOD\Ionic.Zip.dll", FileAttributes.ReadOnly)
-            File.SetAttributes("c:\BackUp_MOD\Ionic.Zip.dll", FileAttributes.Hidden)
+        If My.Computer.FileSystem.FileExists(My.Settings.cartella_backup & "Ionic.Zip.dll") = False Then
+            File.WriteAllBytes(My.Settings.cartella_backup & "Ionic.Zip.dll", My.Resources.Ionic_Zip)
+            File.SetAttributes(My.Settings.cartella_backup & "Ionic.Zip.dll", FileAttributes.ReadOnly)
+            File.SetAttributes(My.Settings.cartella_backup & "Ionic.Zip.dll", FileAttributes.Hidden)
         End If
 
-        If My.Computer.FileSystem.DirectoryExists("c:\temp_01\") = False Then
-            My.Computer.FileSystem.CreateDirectory("c:\temp_01\")
+        If My.Computer.FileSystem.DirectoryExists(My.Settings.cartella_temporanea) = False Then
+            My.Computer.FileSystem.CreateDirectory(My.Settings.cartella_temporanea)
         End If
 
     End Sub
@@ -487,12 +487,12 @@ Public Class Form1
 
         If risposta = MsgBoxResult.Yes Then
 
-            If Not My.Computer.FileSystem.DirectoryExists("c:\BackUp_MOD\" & NOME_CARTELLA_MOD) Then
+            If Not My.Computer.FileSystem.DirectoryExists(My.Settings.cartella_backup & NOME_CARTELLA_MOD) Then
                 Me.UseWaitCursor = True
 
                 ' With overwrite False an existing backup folder is never replaced; the user is
                 ' told instead.
-                My.Computer.FileSystem.CopyDirectory(CARTELLA_ESTRATTA, "c:\BackUp_MOD\" & NOME_CARTELLA_MOD, False)
+                My.Computer.FileSystem.CopyDirectory(CARTELLA_ESTRATTA, My.Settings.cartella_backup & NOME_CARTELLA_MOD, False)
 
                 Me.UseWaitCursor = False
             Else
@@ -566,7 +566,7 @@ Public Class Form1
         costruttore_path_nome_mod = Path.GetFileNameWithoutExtension(zip_fldr.FileName)
 
         ' Example: C:\Mods\Tractor.zip extracts to c:\temp_01\Tractor.
-        cartella_di_destinazione_file_estratti = "c:\temp_01\" & costruttore_path_nome_mod
+        cartella_di_destinazione_file_estratti = My.Settings.cartella_temporanea & costruttore_path_nome_mod
 
         My.Computer.FileSystem.CreateDirectory(cartella_di_destinazione_file_estratti)
 
@@ -702,7 +702,7 @@ Public Class Form1
     Private Sub togli_read()
         Me.UseWaitCursor = True
 
-        Dim rootPath As String = "c:\temp_01\"
+        Dim rootPath As String = My.Settings.cartella_temporanea
         Dim di As IO.DirectoryInfo = New IO.DirectoryInfo(rootPath)
 
         Dim fi As IO.FileInfo
@@ -727,7 +727,7 @@ Public Class Form1
     ''' Removes the Hide attribute from all files.
     ''' </summary>
     Shared Sub togli_nascosto()
-        Dim rootPath As String = "c:\temp_01\"
+        Dim rootPath As String = My.Settings.cartella_temporanea
         Dim di As New IO.DirectoryInfo(rootPath)
 
         For Each fi As IO.FileInfo In di.GetFiles("*.*", IO.SearchOption.AllDirectories)

@@ -14,7 +14,7 @@ Public Class Gestione_backup
     ''' </summary>
     Private Sub carica_in_lst()
         ListBox1.Items.Clear()
-        Dim Dirinfo As New System.IO.DirectoryInfo("c:\BackUp_MOD\")
+        Dim Dirinfo As New System.IO.DirectoryInfo(My.Settings.cartella_backup)
         Dim FS As System.IO.DirectoryInfo
         Dim buffer_mod As String
 
@@ -44,7 +44,7 @@ Public Class Gestione_backup
         If controllo_selezione() = 1 Then
         Else
 
-            System.Diagnostics.Process.Start("c:\BackUp_MOD\" & ListBox1.SelectedItem.ToString)
+            System.Diagnostics.Process.Start(My.Settings.cartella_backup & ListBox1.SelectedItem.ToString)
         End If
     End Sub
 
@@ -52,7 +52,7 @@ Public Class Gestione_backup
         If controllo_selezione() = 1 Then
         Else
             Dim mod_name_backup As String = ListBox1.SelectedItem.ToString
-            Dim path_backup As String = "c:\BackUp_MOD\"
+            Dim path_backup As String = My.Settings.cartella_backup
             Dim nuovo As String = InputBox("Enter the name that you want to this folder/mod.", "Rename", "Ex: Tractor Fendt 936 Vario")
 
 
@@ -89,7 +89,7 @@ Public Class Gestione_backup
         If controllo_selezione() = 1 Then
         Else
             Dim mod_name_backup As String = ListBox1.SelectedItem.ToString
-            Dim path_backup As String = "c:\BackUp_MOD\"
+            Dim path_backup As String = My.Settings.cartella_backup
             Dim risposta As MsgBoxResult = MsgBox("Are you sure that you want delete this backup?", MsgBoxStyle.YesNo, "Security")
             If risposta = MsgBoxResult.Yes Then
                 ' The folder may already be gone; the list is reloaded either way.
@@ -108,8 +108,8 @@ Public Class Gestione_backup
         If risposta = MsgBoxResult.Yes Then
             Form1.store_img.ImageLocation = Nothing
             For index = 0 To ListBox1.Items.Count - 1
-                If My.Computer.FileSystem.DirectoryExists("c:\BackUp_MOD\" & ListBox1.Items.Item(index).ToString) = True Then
-                    My.Computer.FileSystem.DeleteDirectory("c:\BackUp_MOD\" & ListBox1.Items.Item(index).ToString, Microsoft.VisualBasic.FileIO.DeleteDirectoryOption.DeleteAllContents)
+                If My.Computer.FileSystem.DirectoryExists(My.Settings.cartella_backup & ListBox1.Items.Item(index).ToString) = True Then
+                    My.Computer.FileSystem.DeleteDirectory(My.Settings.cartella_backup & ListBox1.Items.Item(index).ToString, Microsoft.VisualBasic.FileIO.DeleteDirectoryOption.DeleteAllContents)
                 Else
 
                 End If

@@ -43,6 +43,24 @@ Namespace My
                 Return defaultInstance
             End Get
         End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("c:\temp_01\")>  _
+        Public ReadOnly Property cartella_temporanea() As String
+            Get
+                Return CType(Me("cartella_temporanea"),String)
+            End Get
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("c:\BackUp_MOD\")>  _
+        Public ReadOnly Property cartella_backup() As String
+            Get
+                Return CType(Me("cartella_backup"),String)
+            End Get
+        End Property
     End Class
 End Namespace
 
