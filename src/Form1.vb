@@ -90,9 +90,9 @@ Public Class Form1
 
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
 
-        ' Polled every second: the type selector appears once autosearch_xml_vehicle has put a
-        ' path in lbl_mod_xml.
-        If lbl_mod_xml.Text <> Nothing Then
+        ' Polled every second: the type selector appears once a mod is loaded, that is once
+        ' autosearch_xml_vehicle has put the extracted folder in lbl_cartella.
+        If lbl_cartella.Text <> Nothing Then
             mod_selettore.Visible = True
         End If
 
