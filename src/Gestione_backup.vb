@@ -44,7 +44,7 @@ Public Class Gestione_backup
         If controllo_selezione() = 1 Then
         Else
 
-            System.Diagnostics.Process.Start(My.Settings.cartella_backup & ListBox1.SelectedItem.ToString)
+            System.Diagnostics.Process.Start("explorer.exe", My.Settings.cartella_backup & ListBox1.SelectedItem.ToString)
         End If
     End Sub
 
