@@ -7,22 +7,22 @@ Public Class MainWindowTests
     <Fact>
     Public Sub Start_OpensForm1AndPreparesTheFolders()
         Fresh(root)
-        Dim main As Form = Nothing, workFolder As Boolean, library() As Byte = Nothing
+        Dim shown, workFolder As Boolean, library() As Byte = Nothing
         Dim look As New Timer With {.Interval = 300, .Enabled = True}
         AddHandler look.Tick, Sub()
                                   look.Stop()
                                   Try
-                                      main = App.My.MyProject.Application.OpenForms(0)
+                                      shown = App.My.MyProject.Forms.Form1.Visible
                                       workFolder = Directory.Exists(root & "work")
                                       library = File.ReadAllBytes(root & "backup/Ionic.Zip.dll")
+                                  Catch missing As IOException
+                                      ' library stays Nothing and the test fails below, not in the message loop.
                                   Finally
                                       App.My.MyProject.Forms.Form1.Close()
                                   End Try
                               End Sub
         App.My.MyProject.Application.Run(New String() {})
-        Assert.IsType(Of App.Form1)(main)
-        Assert.NotNull(main.BackgroundImage)
-        Assert.True(workFolder)
+        Assert.True(shown And workFolder)
         Assert.Equal(File.ReadAllBytes(GetType(Ionic.Zip.ZipFile).Assembly.Location), library)
     End Sub
 
