@@ -1,5 +1,3 @@
-Imports App = LS_2011_Patcher__ver._1._0._0._0
-
 Public Class BackupsTests
     Private ReadOnly root As String = NewRoot()
 

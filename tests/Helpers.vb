@@ -1,7 +1,3 @@
-Imports System.ComponentModel
-Imports System.Reflection
-Imports App = LS_2011_Patcher__ver._1._0._0._0
-
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>

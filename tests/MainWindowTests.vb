@@ -1,6 +1,3 @@
-Imports System.Diagnostics
-Imports App = LS_2011_Patcher__ver._1._0._0._0
-
 Public Class MainWindowTests
     Private ReadOnly root As String = NewRoot()
 
