@@ -149,4 +149,12 @@ Public Module Helpers
                             f.patching.SelectedItem = field
                         End Sub, answers)
     End Function
+
+    ''' <summary>Chooses a field, edits it to the value and saves through PictureBox1, answering the result.</summary>
+    Public Function SaveValue(f As App.Form1, type As Integer, field As String, value As String) As List(Of String)
+        Choose(f, type, field)
+        f.modified.PerformClick()
+        f.inserito.Text = value
+        Return Answered(Sub() Raise(f.PictureBox1, "OnClick"), "OK")
+    End Function
 End Module

@@ -48,10 +48,7 @@ Public Class MainWindowTests
         Dim f = Fresh(root)
         Assert.Equal({"Search not found", "Backup"}, LoadMod(f, MakeZip(root & "Plain.zip", "modDesc.xml", ModDesc), "OK", "No"))
         Pump(Function() f.mod_selettore.Visible)
-        Choose(f, 4, "Price")
-        f.modified.PerformClick()
-        f.inserito.Text = "250"
-        Answered(Sub() Raise(f.PictureBox1, "OnClick"), "OK")
+        SaveValue(f, 4, "Price", "250")
         Assert.Contains(vbTab & "<price>250</price>", File.ReadAllLines(f.FILE_modDesc_xml))
     End Sub
 
@@ -122,10 +119,7 @@ Public Class MainWindowTests
     Public Sub Save_RewritesOnlyTheFieldsLine_AndAnEmptyValueNothing()
         Dim f = Fresh(root)
         LoadMod(f, StandardMod(root), "No")
-        Choose(f, 0, "Fuel tank")
-        f.modified.PerformClick()
-        f.inserito.Text = "150"
-        Assert.Equal({"Patcher"}, Answered(Sub() Raise(f.PictureBox1, "OnClick"), "OK"))
+        Assert.Equal({"Patcher"}, SaveValue(f, 0, "Fuel tank", "150"))
         Dim lines = Vehicle.Split(vbLf)
         lines(2) = vbTab & "<fuelCapacity>150</fuelCapacity>"
         Assert.Equal(lines, File.ReadAllLines(f.FILE_NOMEMOD_xml))
@@ -141,10 +135,7 @@ Public Class MainWindowTests
         Dim f = Fresh(root)
         Dim zip = StandardMod(root)
         LoadMod(f, zip, "No")
-        Choose(f, 0, "Price")
-        f.modified.PerformClick()
-        f.inserito.Text = "5"
-        Answered(Sub() Raise(f.PictureBox1, "OnClick"), "OK")
+        SaveValue(f, 0, "Price", "5")
         Directory.CreateDirectory(root & "out")
         f.send_me_a_zip_files.SelectedPath = root & "out"
 
