@@ -134,7 +134,7 @@ Public Class Form1
             If builder.Items(i).ToString.Contains("<image active=") Then
                 ' PictureBox cannot load .dds, so no preview is attempted for such an image.
                 If builder.Items(i).ToString.Contains(".dds") Then
-                    Exit Sub
+                    Exit For
                 End If
                 ' Example: <image active="store.png" /> splits into three parts and spezza(1) is
                 ' store.png, the first quoted value on the line.
