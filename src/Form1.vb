@@ -340,7 +340,7 @@ Public Class Form1
 
             End If
         Next
-        If prima = 0 Then
+        If TROVA Is Nothing Then
             MsgBox("The search isn't successful." & Chr(13) & "You probably have chosen a wrong type for this mod.", MsgBoxStyle.Exclamation, "Error search")
         End If
     End Function
