@@ -780,7 +780,8 @@ Public Class Form1
 
 
     Private Sub DoSave(ByVal p As Object)
-        Me.UseWaitCursor = True
+        ' DoSave runs on the worker thread, so the form's cursor is set on its own thread.
+        Me.Invoke(New MethodInvoker(Sub() Me.UseWaitCursor = True))
         Dim options As WorkerOptions = TryCast(p, WorkerOptions)
         Try
 
@@ -795,8 +796,11 @@ Public Class Form1
         Catch exc1 As Exception
 
             MessageBox.Show(String.Format("Exception while zipping: {0}", exc1.Message))
+            ' No new zip exists, so the original mod is neither offered for deletion nor renamed.
+            Exit Sub
+        Finally
+            Me.Invoke(New MethodInvoker(Sub() Me.UseWaitCursor = False))
         End Try
-        Me.UseWaitCursor = False
 
         Dim RISPOSTA As MsgBoxResult
         RISPOSTA = MsgBox("This is the path of new mod: " & Chr(13) & send_file & Chr(13) & Chr(13) & "Do you want deleta the ORIGINAL MOD?", MsgBoxStyle.YesNo, "Delete orinal mod?")

@@ -138,6 +138,10 @@ Public Class MainWindowTests
         SaveValue(f, 0, "Price", "5")
         Directory.CreateDirectory(root & "out")
         f.send_me_a_zip_files.SelectedPath = root & "out"
+        Directory.CreateDirectory(root & "out/Tractor_BY_LS_2011_v3.zip")
+        Assert.Equal({"Browse For Folder", ""}, Answered(AddressOf f.comprimi_ed_invia.PerformClick, "OK", "OK"))
+        Assert.True(File.Exists(zip))
+        Directory.Delete(root & "out/Tractor_BY_LS_2011_v3.zip")
 
         Assert.Equal({"Browse For Folder", "Delete orinal mod?", "No copy mod in game ;)", "Rename new mod?", "Renaming. . .", "Successful"},
                      Answered(AddressOf f.comprimi_ed_invia.PerformClick, "OK", "Yes", "OK", "Yes", "Fendt|OK", "OK"))
