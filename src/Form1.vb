@@ -821,7 +821,7 @@ Public Class Form1
             Dim mod_name As String = InputBox("This is the current name of new mod created:" & Chr(13) & NOME_CARTELLA_MOD & "_BY_LS_2011_v3" & Chr(13) & "Enter the name you want to assign without spaces.", "Renaming. . .", "Es:Fendt_tractor")
 
             With mod_name
-                If .Contains(ChrW(8)) Or .Contains(ChrW(9)) Or .Contains("?") Or Not .Contains(".") Then
+                If Not (.Length = 0 Or .Contains(" ") Or .Contains(ChrW(8)) Or .Contains(ChrW(9)) Or .Contains("?") Or .Contains(".")) Then
 
                     If Not My.Computer.FileSystem.FileExists(send_file1 & mod_name & ".zip") Then
                         ' RenameFile takes a bare name, so the file stays in send_file1, which is

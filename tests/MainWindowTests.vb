@@ -152,6 +152,9 @@ Public Class MainWindowTests
 
         Assert.Contains("File exist", Answered(AddressOf f.comprimi_ed_invia.PerformClick, "OK", "No", "Yes", "Fendt|OK", "OK"))
         Assert.True(File.Exists(root & "out/Tractor_BY_LS_2011_v3.zip"))
+        Assert.Contains("Not successful", Answered(AddressOf f.comprimi_ed_invia.PerformClick, "OK", "No", "Yes", "Fendt tractor|OK", "OK"))
+        Assert.Contains("Not successful", Answered(AddressOf f.comprimi_ed_invia.PerformClick, "OK", "No", "Yes", "Cancel", "OK"))
+        Assert.Equal({"Fendt.zip", "Tractor_BY_LS_2011_v3.zip"}, Directory.GetFiles(root & "out").Select(AddressOf Path.GetFileName).OrderBy(Function(n) n))
     End Sub
 
     <Fact>
