@@ -503,7 +503,7 @@ Public Class Form1
 
     End Sub
 
-    Private Sub Button1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles gestisci_backup.Click
+    Private Sub gestisci_backup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles gestisci_backup.Click
 
         Gestione_backup.Show()
 
@@ -513,7 +513,7 @@ Public Class Form1
 
 #Region "LOAD ZIP"
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles seleziona_mod_zip.Click
+    Private Sub seleziona_mod_zip_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles seleziona_mod_zip.Click
 
         zip_fldr.ShowDialog()
 
@@ -744,7 +744,7 @@ Public Class Form1
         Next
     End Sub
 
-    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles comprimi_ed_invia.Click
+    Private Sub comprimi_ed_invia_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles comprimi_ed_invia.Click
 
         If send_me_a_zip_files.ShowDialog() = Windows.Forms.DialogResult.OK Then
             ' Example: folder C:\Mods and mod Tractor give C:\Mods\Tractor_BY_LS_2011_v3.zip;
