@@ -633,7 +633,7 @@ Public Class Form1
     Private Sub autosearch_xml_vehicle()
         Me.UseWaitCursor = True
 
-        Dim non_identidicato As Boolean = False 'se trova il file da modificare diventa TRUE
+        Dim identificato As Boolean = False 'se trova il file da modificare diventa TRUE
 
         Dim rootPath As String = cartella_di_destinazione_file_estratti
         Dim di As IO.DirectoryInfo = New IO.DirectoryInfo(rootPath)
@@ -656,23 +656,23 @@ Public Class Form1
                 If piano_temp.ReadLine().Contains("</vehicle>") Then
                     FILE_NOMEMOD_xml = mod_xml
                     lbl_mod_xml.Text = mod_xml
-                    non_identidicato = True
+                    identificato = True
                     piano_temp.Close()
                     Exit For
                 End If
 
                 ' The flag is reset on every non-matching line, so after the loops it is True only
                 ' after a match.
-                non_identidicato = False
+                identificato = False
             Loop
 
             piano_temp.Close()
         Next
 
-        If non_identidicato = False Then
+        If identificato = False Then
             MsgBox("Can not find file NOMEMOD.xml" & Chr(13) & "The vehicle type was not stated in any xml file." & Chr(13) & "You can change only the price of this mod.", MsgBoxStyle.Exclamation, "Search not found")
         End If
-        non_identidicato = False
+        identificato = False
 
         For Each fi In di.GetFiles("*.xml", IO.SearchOption.AllDirectories)
             ' Case-sensitive substring of the full path, so the first XML whose path contains
@@ -684,13 +684,13 @@ Public Class Form1
 
                 NOME_CARTELLA_MOD = costruttore_path_nome_mod
 
-                non_identidicato = True
+                identificato = True
                 Exit For
             End If
-            non_identidicato = False
+            identificato = False
         Next
 
-        If non_identidicato = False Then
+        If identificato = False Then
             ' After this message End terminates the whole application.
             MsgBox("Unable to change this mod." & Chr(13) & "ModDesc.xml missing files.", MsgBoxStyle.Critical, "IT ISN'T A MOD OF LS 2011")
             End
