@@ -16,11 +16,9 @@ Public Class Gestione_backup
         ListBox1.Items.Clear()
         Dim Dirinfo As New System.IO.DirectoryInfo(My.Settings.cartella_backup)
         Dim FS As System.IO.DirectoryInfo
-        Dim buffer_mod As String
 
         For Each FS In Dirinfo.GetDirectories()
-            buffer_mod = FS.Name
-            ListBox1.Items.Add(buffer_mod).ToString()
+            ListBox1.Items.Add(FS.Name)
         Next
         'rendere modificabile tutti i file dw
         Dim fileEntries As FileInfo() = Dirinfo.GetFiles("*.*", SearchOption.AllDirectories)
@@ -117,8 +115,7 @@ Public Class Gestione_backup
             MsgBox("I hope you're emptying the backup because the mods are working patched.", MsgBoxStyle.Information, "^^")
             ' Resets the main window's patching state and fields so nothing there still refers to
             ' a deleted backup.
-            Dim mod_form1 As Form1 = Form1
-            With mod_form1
+            With Form1
                 .CARTELLA_ESTRATTA = Nothing
                 .NOME_FILE_SELEZIONATO = Nothing
                 .FILE_modDesc_xml = Nothing
