@@ -138,7 +138,7 @@ Public Class Form1
                 End If
                 ' Example: <image active="store.png" /> splits into three parts and spezza(1) is
                 ' store.png, the first quoted value on the line.
-                Dim spezza() As String = Split(builder.Items(i).ToString, Chr(34)) '" La virgoletta corrisponde a Chr(34)
+                Dim spezza() As String = Split(builder.Items(i).ToString, ControlChars.Quote)
                 Dim nome_immagine As String = spezza(1)
 
                 ' The image path is relative to the extracted folder, so CARTELLA_ESTRATTA must
@@ -341,7 +341,7 @@ Public Class Form1
             End If
         Next
         If TROVA Is Nothing Then
-            MsgBox("The search isn't successful." & Chr(13) & "You probably have chosen a wrong type for this mod.", MsgBoxStyle.Exclamation, "Error search")
+            MsgBox("The search isn't successful." & vbCr & "You probably have chosen a wrong type for this mod.", MsgBoxStyle.Exclamation, "Error search")
         End If
     End Function
 
@@ -354,7 +354,7 @@ Public Class Form1
             ' An empty in_game_txt means TROVA found no line, so editing stays off and nothing can
             ' be saved.
             If in_game_txt.Text = Nothing Then
-                MsgBox("The search isn't successful." & Chr(13) & "You probably have chosen a wrong type for this mod.", MsgBoxStyle.Exclamation, "Error search")
+                MsgBox("The search isn't successful." & vbCr & "You probably have chosen a wrong type for this mod.", MsgBoxStyle.Exclamation, "Error search")
                 Exit Sub
             End If
 
@@ -423,17 +423,17 @@ Public Class Form1
 
     Private Sub inserito_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles inserito.KeyPress
         With e
-            ' Only digits and "." pass; setting KeyChar to ChrW(0) drops the keystroke.
+            ' Only digits and "." pass; setting KeyChar to ControlChars.NullChar drops the keystroke.
             If .KeyChar = "1" Or .KeyChar = "2" Or .KeyChar = "3" Or .KeyChar = "4" Or .KeyChar = "5" Or .KeyChar = "6" _
                 Or .KeyChar = "7" Or .KeyChar = "8" Or .KeyChar = "9" Or .KeyChar = "0" Or .KeyChar = "." Then
             Else
-                .KeyChar = ChrW(0)
+                .KeyChar = ControlChars.NullChar
             End If
 
             ' Allows at most one decimal point.
             If inserito.Text.Contains(".") Then
                 If .KeyChar = "." Then
-                    .KeyChar = ChrW(0)
+                    .KeyChar = ControlChars.NullChar
                 End If
             End If
         End With
@@ -464,7 +464,7 @@ Public Class Form1
         Next i
         ' The whole matched line is rewritten as one tab plus open tag, value and close tag, so
         ' anything else on that line is not written back.
-        piano_temp.WriteLine(ChrW(9) & prima_tag & inserito.Text & dopo_tag)
+        piano_temp.WriteLine(vbTab & prima_tag & inserito.Text & dopo_tag)
         For n = rigo_dopo To builder.Items.Count - 1
             piano_temp.WriteLine(builder.Items(n).ToString)
         Next n
@@ -670,7 +670,7 @@ Public Class Form1
         Next
 
         If identificato = False Then
-            MsgBox("Can not find file NOMEMOD.xml" & Chr(13) & "The vehicle type was not stated in any xml file." & Chr(13) & "You can change only the price of this mod.", MsgBoxStyle.Exclamation, "Search not found")
+            MsgBox("Can not find file NOMEMOD.xml" & vbCr & "The vehicle type was not stated in any xml file." & vbCr & "You can change only the price of this mod.", MsgBoxStyle.Exclamation, "Search not found")
         End If
         identificato = False
 
@@ -692,7 +692,7 @@ Public Class Form1
 
         If identificato = False Then
             ' After this message End terminates the whole application.
-            MsgBox("Unable to change this mod." & Chr(13) & "ModDesc.xml missing files.", MsgBoxStyle.Critical, "IT ISN'T A MOD OF LS 2011")
+            MsgBox("Unable to change this mod." & vbCr & "ModDesc.xml missing files.", MsgBoxStyle.Critical, "IT ISN'T A MOD OF LS 2011")
             End
         End If
 
@@ -803,7 +803,7 @@ Public Class Form1
         End Try
 
         Dim RISPOSTA As MsgBoxResult
-        RISPOSTA = MsgBox("This is the path of new mod: " & Chr(13) & send_file & Chr(13) & Chr(13) & "Do you want deleta the ORIGINAL MOD?", MsgBoxStyle.YesNo, "Delete orinal mod?")
+        RISPOSTA = MsgBox("This is the path of new mod: " & vbCr & send_file & vbCr & vbCr & "Do you want deleta the ORIGINAL MOD?", MsgBoxStyle.YesNo, "Delete orinal mod?")
 
         If RISPOSTA = MsgBoxResult.Yes Then
             ' Only the originally selected zip is deleted; the extracted folder and any backup
@@ -816,12 +816,12 @@ Public Class Form1
 
 
         Dim RISPOSTA2 As MsgBoxResult
-        RISPOSTA2 = MsgBox("Do you want rename the new mod created?" & Chr(13) & "(The current name is " & NOME_CARTELLA_MOD & "_BY_LS_2011_v3)", MsgBoxStyle.YesNo, "Rename new mod?")
+        RISPOSTA2 = MsgBox("Do you want rename the new mod created?" & vbCr & "(The current name is " & NOME_CARTELLA_MOD & "_BY_LS_2011_v3)", MsgBoxStyle.YesNo, "Rename new mod?")
         If RISPOSTA2 = MsgBoxResult.Yes Then
-            Dim mod_name As String = InputBox("This is the current name of new mod created:" & Chr(13) & NOME_CARTELLA_MOD & "_BY_LS_2011_v3" & Chr(13) & "Enter the name you want to assign without spaces.", "Renaming. . .", "Es:Fendt_tractor")
+            Dim mod_name As String = InputBox("This is the current name of new mod created:" & vbCr & NOME_CARTELLA_MOD & "_BY_LS_2011_v3" & vbCr & "Enter the name you want to assign without spaces.", "Renaming. . .", "Es:Fendt_tractor")
 
             With mod_name
-                If Not (.Length = 0 Or .Contains(" ") Or .Contains(ChrW(8)) Or .Contains(ChrW(9)) Or .Contains("?") Or .Contains(".")) Then
+                If Not (.Length = 0 Or .Contains(" ") Or .Contains(vbBack) Or .Contains(vbTab) Or .Contains("?") Or .Contains(".")) Then
 
                     If Not My.Computer.FileSystem.FileExists(send_file1 & mod_name & ".zip") Then
                         ' RenameFile takes a bare name, so the file stays in send_file1, which is
@@ -835,8 +835,8 @@ Public Class Form1
 
 
                 Else
-                    MsgBox("The name syntax is not correct." & Chr(13) & "You don't enter any spaces or special characters." & Chr(13) & Chr(13) _
-                           & "Proceed to manually rename the file located in" & Chr(13) & send_file, MsgBoxStyle.Exclamation, "Not successful")
+                    MsgBox("The name syntax is not correct." & vbCr & "You don't enter any spaces or special characters." & vbCr & vbCr _
+                           & "Proceed to manually rename the file located in" & vbCr & send_file, MsgBoxStyle.Exclamation, "Not successful")
 
 
                 End If
