@@ -28,7 +28,7 @@ Public Class Form1
     Private _progress2MaxFactor As Int32
     Private _entriesToZip As Int32
     Public send_file As String
-    Public send_file1 As String
+    Public send_folder As String
 
 #Region "GRAFICA"
 
@@ -748,9 +748,9 @@ Public Class Form1
 
         If send_me_a_zip_files.ShowDialog() = Windows.Forms.DialogResult.OK Then
             ' Example: folder C:\Mods and mod Tractor give C:\Mods\Tractor_BY_LS_2011_v3.zip;
-            ' send_file1 keeps the folder with a trailing backslash for the rename check.
+            ' send_folder keeps the folder with a trailing backslash for the rename check.
             send_file = System.IO.Path.GetFullPath(send_me_a_zip_files.SelectedPath) & "\" & NOME_CARTELLA_MOD & "_BY_LS_2011_v3.zip"
-            send_file1 = System.IO.Path.GetFullPath(send_me_a_zip_files.SelectedPath) & "\"
+            send_folder = System.IO.Path.GetFullPath(send_me_a_zip_files.SelectedPath) & "\"
         Else
             MsgBox("Impossibile creare il file zip senza una destinazione.", MsgBoxStyle.Exclamation, "Folder don't select")
             Exit Sub
@@ -823,8 +823,8 @@ Public Class Form1
             With mod_name
                 If Not (.Length = 0 Or .Contains(" ") Or .Contains(vbBack) Or .Contains(vbTab) Or .Contains("?") Or .Contains(".")) Then
 
-                    If Not My.Computer.FileSystem.FileExists(send_file1 & mod_name & ".zip") Then
-                        ' RenameFile takes a bare name, so the file stays in send_file1, which is
+                    If Not My.Computer.FileSystem.FileExists(send_folder & mod_name & ".zip") Then
+                        ' RenameFile takes a bare name, so the file stays in send_folder, which is
                         ' why the existence check prefixes that folder.
                         My.Computer.FileSystem.RenameFile(send_file, mod_name & ".zip")
                         MsgBox("The new mod was been renamed.", MsgBoxStyle.Information, "Successful")
